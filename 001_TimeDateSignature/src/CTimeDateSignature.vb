@@ -351,7 +351,7 @@ ErrorHandler:
                     SafeBody = safeItem.subject
                     insertAt = InStr(1, safeItem.Subject, sHTML, CompareMethod.Text)
                     If insertAt > 0 Then
-                        originalSubject = Left(safeItem.Subject, insertAt)
+                        originalSubject = Left(safeItem.Subject, insertAt - 1)
                     Else
                         originalSubject = safeItem.Subject
                     End If

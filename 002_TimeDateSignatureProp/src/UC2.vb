@@ -142,7 +142,7 @@ SetDirtyError:
 		End Get
 	End Property
 
-	WriteOnly Property Enabled() As Boolean
+	WriteOnly Property Enabled() As Boolean Implements ElnetoInterfaceEngine.IModulePropAPI.Enabled
 		Set(ByVal Value As Boolean)
 			'UPGRADE_NOTE: Controls was upgraded to System.Windows.Forms.Control.Controls. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="B09A0ACA-FC78-48B3-AD87-A9481F3CE3CA"'
 			Dim ctl As Object
