@@ -331,7 +331,7 @@ LoadValues_ERR:
         HandleMouseMove(lblDateFormat.Name)
     End Sub
 
-    Private Sub cboDateFormat_MouseMove(ByRef Button As Short, ByRef Shift As Short, ByRef X As Single, ByRef Y As Single)
+    Private Sub cboDateFormat_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles cboDateFormat.MouseMove
         HandleMouseMove(cboDateFormat.Name)
     End Sub
 
@@ -339,7 +339,7 @@ LoadValues_ERR:
         HandleMouseMove(lblTimeFormat.Name)
     End Sub
 
-    Private Sub cboTimeFormat_MouseMove(ByRef Button As Short, ByRef Shift As Short, ByRef X As Single, ByRef Y As Single)
+    Private Sub cboTimeFormat_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles cboTimeFormat.MouseMove
         HandleMouseMove(cboTimeFormat.Name)
     End Sub
 
