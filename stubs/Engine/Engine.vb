@@ -63,7 +63,7 @@ Public Module Program
     End Function
 
     ''' <summary>Sends one outgoing mail item through the module, from its start to its shutdown.</summary>
-    Public Sub Send(ByVal item As MailItem)
+    Public Sub Send(ByVal item As Object)
         Dim engine As New Engine
         Dim theModule As IModuleAPI = engine.LoadModule("CTimeDateSignature_NET.CTimeDateSignature")
         engine.RaiseItemEvent(EventSelectors.EventSelectorType.EventSelector_MailItemForward, item)
