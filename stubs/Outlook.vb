@@ -3,7 +3,6 @@
 Namespace Microsoft.Office.Interop.Outlook
 
     Public Enum OlBodyFormat
-        olFormatUnspecified = 0
         olFormatPlain = 1
         olFormatHTML = 2
         olFormatRichText = 3

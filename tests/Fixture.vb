@@ -5,7 +5,6 @@ Imports Xunit
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 Public Module Fixture
-    Public Const ModuleProgId As String = "CTimeDateSignature_NET.CTimeDateSignature"
     Private Const Section As String = "TimeDateSignature"
     Private ReadOnly Title As String = ElnetoShared.CYSUtil.YSUtil_GetAppTitle()
 

@@ -43,6 +43,7 @@ Public Class Engine
 End Class
 
 Public Module Program
+    Public Const ModuleProgId As String = "CTimeDateSignature_NET.CTimeDateSignature"
     Private Const Usage As String = "usage: Engine send plain|rtf|html SUBJECT BODY" & vbLf & "       Engine options [PROGID]"
 
     Public Function Main(ByVal args As String()) As Integer
@@ -65,7 +66,7 @@ Public Module Program
     ''' <summary>Sends one outgoing mail item through the module, from its start to its shutdown.</summary>
     Public Sub Send(ByVal item As Object)
         Dim engine As New Engine
-        Dim theModule As IModuleAPI = engine.LoadModule("CTimeDateSignature_NET.CTimeDateSignature")
+        Dim theModule As IModuleAPI = engine.LoadModule(ModuleProgId)
         engine.RaiseItemEvent(EventSelectors.EventSelectorType.EventSelector_MailItemForward, item)
         theModule.YSShutdown()
     End Sub
