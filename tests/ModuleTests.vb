@@ -36,7 +36,7 @@ Public Class ModuleTests
     <InlineData("plain", "See the figures.", "See the figures." & vbCrLf & vbCrLf & Stamp)>
     <InlineData("plain", "Hi" & vbCrLf & "From: a" & vbCrLf & "-----Original Message-----", "Hi" & vbCrLf & "From: a" & vbCrLf & Stamp & vbCrLf & vbCrLf & "-----Original Message-----")>
     <InlineData("plain", "Hi" & vbCrLf & "From: a", "Hi" & vbCrLf & Stamp & vbCrLf & vbCrLf & "From: a")>
-    <InlineData("rtf", "{\rtf1 Hi\par -----Original Message-----\par From: a}", "{\rtf1 Hi\par " & Stamp & vbCrLf & vbCrLf & "-----Original Message-----\par From: a}")>
+    <InlineData("rtf", "{\rtf1 Hi\par -----Original Message-----\par From: a}", "{\rtf1 Hi\par " & Stamp & "\par" & vbCrLf & "\par" & vbCrLf & "-----Original Message-----\par From: a}")>
     <InlineData("rtf", "{\rtf1 Hi}", "{\rtf1 Hi\par" & vbCrLf & Stamp & "\par}")>
     <InlineData("rtf", "Hi", "Hi\par" & vbCrLf & Stamp & "\par}")>
     <InlineData("html", "<html><body>Hi</body></html>", "<html><body>Hi<p>" & Stamp & "</p></body></html>")>
@@ -112,6 +112,8 @@ Public Class ModuleTests
         Dim zones = CreateObject("CTimeZone_NET.CTimeZone")
         Dim zone = TimeZone.CurrentTimeZone
         Assert.Equal("EST", zones.GetTZAbbreviation("Eastern Standard Time"))
+        Assert.Equal({"ACST", "ACDT", "AEST", "AEDT"}, {zones.GetTZAbbreviation("Australian Central Standard Time"), zones.GetTZAbbreviation("Australian Central Daylight Time"),
+                                                       zones.GetTZAbbreviation("Australian Eastern Standard Time"), zones.GetTZAbbreviation("Australian Eastern Daylight Time")})
         Assert.Equal("Martian Time", zones.GetTZAbbreviation("Martian Time"))
         Assert.Equal(zones.GetTZAbbreviation(If(zone.IsDaylightSavingTime(Now), zone.DaylightName, zone.StandardName)), zones.GetTZAbbreviation(""))
     End Sub

@@ -398,7 +398,7 @@ ErrorHandler:
 
                                 WriteToLog("ProcessOutgoingEmail", "Adding to RTF body: '" & timeStamp & "'")
                                 line = 36
-                                safeItem.RTFBody = stringStart & timeStamp & vbCrLf & vbCrLf & stringEnd
+                                safeItem.RTFBody = stringStart & timeStamp & "\par" & vbCrLf & "\par" & vbCrLf & stringEnd
                             Else
                                 ' This is not a reply or forward. Look for the last curly brace, if present.
                                 line = 38

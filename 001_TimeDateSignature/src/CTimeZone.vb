@@ -65,8 +65,17 @@ Option Explicit On
 			End If
 		End If
 		
+		' The Australian names hold the US ones ("Central Standard Time"), so they are matched first
+		If InStr(1, tempTZ, "Australian Central Daylight Time", CompareMethod.Text) Then 
+			GetTZAbbreviation = "ACDT"
+		ElseIf InStr(1, tempTZ, "Australian Central Standard Time", CompareMethod.Text) Then 
+			GetTZAbbreviation = "ACST"
+		ElseIf InStr(1, tempTZ, "Australian Eastern Daylight Time", CompareMethod.Text) Then 
+			GetTZAbbreviation = "AEDT"
+		ElseIf InStr(1, tempTZ, "Australian Eastern Standard Time", CompareMethod.Text) Then 
+			GetTZAbbreviation = "AEST"
 		' Standard US time zones and Daylight time zones
-		If InStr(1, tempTZ, "Eastern Standard Time", CompareMethod.Text) Then
+		ElseIf InStr(1, tempTZ, "Eastern Standard Time", CompareMethod.Text) Then
 			GetTZAbbreviation = "EST"
 		ElseIf InStr(1, tempTZ, "Eastern Daylight Time", CompareMethod.Text) Then 
 			GetTZAbbreviation = "EDT"
@@ -95,18 +104,10 @@ Option Explicit On
 			' Military zones map to one letter, while other codes run to four letters. A field
 			' that shows the result must allow for any length, including an unmatched full name.
 			GetTZAbbreviation = "A"
-		ElseIf InStr(1, tempTZ, "Australian Central Daylight Time", CompareMethod.Text) Then 
-			GetTZAbbreviation = "ACDT"
-		ElseIf InStr(1, tempTZ, "Australian Central Standard Time", CompareMethod.Text) Then 
-			GetTZAbbreviation = "ACST"
 			
 			' Collision with Eastern Daylight Time
 		ElseIf InStr(1, tempTZ, "Atlantic Daylight Time", CompareMethod.Text) Then 
 			GetTZAbbreviation = "ADT"
-		ElseIf InStr(1, tempTZ, "Australian Eastern Daylight Time", CompareMethod.Text) Then 
-			GetTZAbbreviation = "AEDT"
-		ElseIf InStr(1, tempTZ, "Australian Eastern Standard Time", CompareMethod.Text) Then 
-			GetTZAbbreviation = "AEST"
 		ElseIf InStr(1, tempTZ, "Alaska Daylight Time", CompareMethod.Text) Then 
 			GetTZAbbreviation = "AKDT"
 		ElseIf InStr(1, tempTZ, "Alaska Standard Time", CompareMethod.Text) Then 
@@ -182,7 +183,7 @@ Option Explicit On
 			GetTZAbbreviation = "HNA"
 		ElseIf InStr(1, tempTZ, "Heure Normale du Centre", CompareMethod.Text) Then 
 			GetTZAbbreviation = "HNC"
-		ElseIf InStr(1, tempTZ, "Heure Normale de l'Est North", CompareMethod.Text) Then 
+		ElseIf InStr(1, tempTZ, "Heure Normale de l'Est", CompareMethod.Text) Then 
 			GetTZAbbreviation = "HNE"
 		ElseIf InStr(1, tempTZ, "Heure Normale du Pacifique", CompareMethod.Text) Then 
 			GetTZAbbreviation = "HNP"
