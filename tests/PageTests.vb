@@ -59,10 +59,12 @@ Public Class PageTests
     <Theory>
     <InlineData("UC1_NET.UC1")>
     <InlineData("UC1_NET.UC2")>
-    Public Sub LoadingLeavesThePageCleanAndAnEditTellsTheHostUntilApply(ByVal progId As String)
+    Public Sub LoadingAndLeavingAnUnchangedFormatLeaveThePageCleanAndAnEditTellsTheHostUntilApply(ByVal progId As String)
         Settings()
         Using window = Open(progId)
             Dim apply = Find(Of Button)(window, "apply")
+            Raise(Find(Of ComboBox)(window, "cboDateFormat"), "OnValidating", New ComponentModel.CancelEventArgs)
+            Raise(Find(Of ComboBox)(window, "cboTimeFormat"), "OnValidating", New ComponentModel.CancelEventArgs)
             Assert.False(window.Page.Dirty Or apply.Enabled)
             Find(Of ComboBox)(window, "cboTimeFormat").Text = "HH:mm"
             Assert.True(window.Page.Dirty And apply.Enabled)

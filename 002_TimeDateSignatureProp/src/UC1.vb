@@ -52,14 +52,15 @@ SetDirty_ERR:
     End Sub
 
     ''' <summary>
-    ''' Marks the page dirty only when the text differs from the stored value. An empty stored value
-    ''' counts as different. Cancel is passed back unchanged, so focus can always leave.
+    ''' Marks the page dirty only when the text differs from the stored value, or from the default
+    ''' that LoadValues shows when none is stored. Cancel is passed back unchanged, so focus can
+    ''' always leave.
     ''' </summary>
     Private Sub cboDateFormat_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles cboDateFormat.Validating
         Dim Cancel As Boolean = eventArgs.Cancel
         Dim sOldValue As String
 
-        sOldValue = GetSetting(YSUtil_GetAppTitle, m_section, "DateFormat", "")
+        sOldValue = GetSetting(YSUtil_GetAppTitle, m_section, "DateFormat", "MM/dd/yyyy")
         If CStr(sOldValue) <> cboDateFormat.Text Then
             SetDirty()
         End If
@@ -71,7 +72,7 @@ SetDirty_ERR:
         Dim Cancel As Boolean = eventArgs.Cancel
         Dim sOldValue As String
 
-        sOldValue = GetSetting(YSUtil_GetAppTitle, m_section, "TimeFormat", "")
+        sOldValue = GetSetting(YSUtil_GetAppTitle, m_section, "TimeFormat", "h:mm tt")
         If CStr(sOldValue) <> cboTimeFormat.Text Then
             SetDirty()
         End If

@@ -58,8 +58,8 @@ SetDirtyError:
 		Dim sVal As String
 
 		' The saved value is compared with the edited text. With nothing saved the default is
-		' empty, so any non-empty text marks the page dirty.
-		sVal = GetSetting(YSUtil_GetAppTitle(), m_section, "DateFormat", "")
+		' the one LoadValues shows.
+		sVal = GetSetting(YSUtil_GetAppTitle(), m_section, "DateFormat", "m/d/yy")
 		If sVal <> Me.cboDateFormat.Text Then
 			SetDirty()
 		End If
@@ -71,7 +71,7 @@ SetDirtyError:
 		Dim Cancel As Boolean = eventArgs.Cancel
 		Dim sVal As String
 
-		sVal = GetSetting(YSUtil_GetAppTitle(), m_section, "TimeFormat", "")
+		sVal = GetSetting(YSUtil_GetAppTitle(), m_section, "TimeFormat", "h:nn AMPM")
 		If sVal <> Me.cboTimeFormat.Text Then
 			SetDirty()
 		End If
