@@ -48,11 +48,12 @@ Public Class ModuleTests
     End Sub
 
     <Theory>
-    <InlineData("0", "Report", "Report" & Stamp)>
-    <InlineData("1", "Report", Stamp & "Report")>
-    <InlineData("0", "Report " & Stamp, "Report " & Stamp)>
-    Public Sub SubjectIsStampedAfterOrBeforeTheSubjectAndAStampItHoldsIsNotRepeated(ByVal before As String, ByVal subject As String, ByVal expected As String)
-        Settings("DateFormat", "yyyy", "DateTimeStampText", Stamp, "InsertIntoSubject", "1", "InsertTimeBeforeSubject", before)
+    <InlineData(Stamp, "0", "Report", "Report" & Stamp)>
+    <InlineData(Stamp, "1", "Report", Stamp & "Report")>
+    <InlineData(Stamp, "0", "Report " & Stamp, "Report " & Stamp)>
+    <InlineData("", "0", "Report", "Report")>
+    Public Sub SubjectIsStampedAfterOrBeforeTheSubjectAndAStampItHoldsIsNotRepeated(ByVal template As String, ByVal before As String, ByVal subject As String, ByVal expected As String)
+        Settings("DateFormat", "yyyy", "DateTimeStampText", template, "InsertIntoSubject", "1", "InsertTimeBeforeSubject", before)
         Dim item = MakeMailItem("plain", subject, "Body")
         Send(item)
         Assert.Equal({expected, "Body"}, {item.Subject, item.Body})

@@ -350,7 +350,8 @@ ErrorHandler:
                 If insertAt2 <> 0 Then
                     SafeBody = safeItem.subject
                     insertAt = InStr(1, safeItem.Subject, sHTML, CompareMethod.Text)
-                    If insertAt > 0 Then
+                    ' InStr finds an empty template at 1, which would cut the whole subject.
+                    If insertAt > 0 And sHTML <> "" Then
                         originalSubject = Left(safeItem.Subject, insertAt - 1)
                     Else
                         originalSubject = safeItem.Subject
