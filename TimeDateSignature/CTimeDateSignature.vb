@@ -48,11 +48,11 @@ ErrorHandler:
 
     Private Function IModuleAPI_YSShutdown() As Integer Implements IModuleAPI.YSShutdown
         On Error GoTo ErrorHandler
-        Dim disp As Redemption.MAPIUtils = CreateObject("SSOutlook.SSMAPIUtils")
+        Dim mapiUtils As Redemption.MAPIUtils = CreateObject("SSOutlook.SSMAPIUtils")
         ' Releases the MAPI resources Redemption holds before the log entry is written and the
         ' engine reference dropped.
-        disp.Cleanup()
-        disp = Nothing
+        mapiUtils.Cleanup()
+        mapiUtils = Nothing
         Dim log As New CLog
         log.SaveMessage(m_section, "Shutdown", "TimeDateSignature is stopping", False)
         log = Nothing
@@ -101,18 +101,18 @@ ErrorHandler:
 
     'Test function 06-03-2013
     Public Function GetLoginName() As String
-        Dim LineName As String
-        LineName = My.User.Name
+        Dim loginName As String
+        loginName = My.User.Name
         ' Falls back to the USERNAME environment variable when My.User.Name is empty.
-        If LineName = "" Then
-            LineName = Environ("USERNAME")
+        If loginName = "" Then
+            loginName = Environ("USERNAME")
         End If
-        GetLoginName = LineName
+        GetLoginName = loginName
     End Function
 
     Private Sub EnsureDefaultSettings()
         Dim author As String
-        Dim temp As String
+        Dim storedDateFormat As String
         On Error GoTo ErrorHandler
 
         'Test function 06-03-2013
@@ -125,8 +125,8 @@ ErrorHandler:
         ' "Not Found" is a sentinel: defaults for all four keys are written only when DateFormat
         ' is absent, so a missing TimeFormat or template alone is not restored. Author, by
         ' contrast, is overwritten with the login name on every call.
-        temp = GetSetting(CYSUtil.YSUtil_GetAppTitle, m_section, "DateFormat", "Not Found")
-        If temp = "Not Found" Then
+        storedDateFormat = GetSetting(CYSUtil.YSUtil_GetAppTitle, m_section, "DateFormat", "Not Found")
+        If storedDateFormat = "Not Found" Then
             SaveSetting(CYSUtil.YSUtil_GetAppTitle, m_section, "InsertIntoSubject", "0")
             SaveSetting(CYSUtil.YSUtil_GetAppTitle, m_section, "DateFormat", "MM/dd/yyyy")
             SaveSetting(CYSUtil.YSUtil_GetAppTitle, m_section, "TimeFormat", "h:mm tt")
@@ -237,15 +237,14 @@ ErrorHandler:
 
     Private Function ProcessOutgoingEmail(ByRef item As Object) As Integer
         Dim dateFormatText As String
-        Dim afterFormat As String
+        Dim dateText As String
         Dim timeFormat As String
-        Dim timeTemp As String
+        Dim timeText As String
         Dim timeStamp As String
         Dim author As String
         Dim insertAt As Integer
-        Dim sHTML As String
+        Dim stampTemplate As String
         Dim safeItem As Object
-        Dim SafeBody As String
         Dim originalSubject As String
         Dim stringStart As String
         Dim stringEnd As String
@@ -266,14 +265,14 @@ ErrorHandler:
             timeFormat = GetSetting(CYSUtil.YSUtil_GetAppTitle, m_section, "TimeFormat", "h:mm tt")
             ' Format uses the saved patterns: with the defaults, month 3 day 5 gives "03/05/" plus
             ' the four-digit year, and 14:07 gives "2:07 PM".
-            afterFormat = Format(Now(), dateFormatText)
-            timeTemp = Format(Now(), timeFormat)
+            dateText = Format(Now(), dateFormatText)
+            timeText = Format(Now(), timeFormat)
             line = 12
             ' Without a saved template nothing is stamped and the wrapper is released.
-            sHTML = GetSetting(CYSUtil.YSUtil_GetAppTitle, m_section, "DateTimeStampText", "Not Found")
+            stampTemplate = GetSetting(CYSUtil.YSUtil_GetAppTitle, m_section, "DateTimeStampText", "Not Found")
             line = 14
-            If sHTML <> "Not Found" Then
-                timeStamp = sHTML
+            If stampTemplate <> "Not Found" Then
+                timeStamp = stampTemplate
                 ' Only the author tag is guarded by a search; the setting is read only when the
                 ' tag is present, falling back to "user".
                 insertAt = InStr(1, timeStamp, "<Author>", CompareMethod.Text)
@@ -287,20 +286,10 @@ ErrorHandler:
                 line = 160
                 WriteToLog("ProcessOutgoingEmail", "Raw Time/Date Signature text: " & timeStamp)
 
-                Dim TheDate As String
-                line = 161
-                ' Testing FormatDateTime
-                TheDate = FormatDateTime(Today, DateFormat.LongDate)
-
-
                 line = 162
-                timeStamp = Replace(timeStamp, "<date>", afterFormat, 1, -1, CompareMethod.Text)
-                Dim theTime As String
-                line = 163
-                theTime = FormatDateTime(Now, DateFormat.LongTime)
-
+                timeStamp = Replace(timeStamp, "<date>", dateText, 1, -1, CompareMethod.Text)
                 line = 164
-                timeStamp = Replace(timeStamp, "<time>", timeTemp, 1, -1, CompareMethod.Text)
+                timeStamp = Replace(timeStamp, "<time>", timeText, 1, -1, CompareMethod.Text)
 
                 line = 165
                 ' The InStr checks use the bare word, so "timezone" also matches inside
@@ -327,12 +316,12 @@ ErrorHandler:
                 line = 167
                 insertAt = InStr(1, timeStamp, "timezone", CompareMethod.Text)
                 If insertAt > 0 Then
-                    Dim cT As New CTimeZone
+                    Dim zone As New CTimeZone
                     line = 168
                     Dim shortTz As String
-                    shortTz = cT.GetTZAbbreviation("")
+                    shortTz = zone.GetTZAbbreviation("")
                     timeStamp = Replace(timeStamp, "<timezone>", shortTz, 1, -1, CompareMethod.Text)
-                    cT = Nothing
+                    zone = Nothing
                 End If
 
                 line = 169
@@ -341,27 +330,26 @@ ErrorHandler:
                 WriteToLog("ProcessOutgoingEmail", "Preparing to add Time Date Signature to email with Subject: '" & safeItem.Subject & "'")
 
                 line = 17
-                Dim insertAt2 As Integer
+                Dim insertIntoSubject As Integer
                 ' CInt raises on a non-numeric setting, which goes to the handler before the
                 ' subject or body is changed. Any nonzero value stamps the subject instead of the
                 ' body.
-                insertAt2 = CInt(GetSetting(CYSUtil.YSUtil_GetAppTitle, m_section, "InsertIntoSubject", "0"))
+                insertIntoSubject = CInt(GetSetting(CYSUtil.YSUtil_GetAppTitle, m_section, "InsertIntoSubject", "0"))
                 line = 18
-                If insertAt2 <> 0 Then
-                    SafeBody = safeItem.subject
-                    insertAt = InStr(1, safeItem.Subject, sHTML, CompareMethod.Text)
+                If insertIntoSubject <> 0 Then
+                    insertAt = InStr(1, safeItem.Subject, stampTemplate, CompareMethod.Text)
                     ' InStr finds an empty template at 1, which would cut the whole subject.
-                    If insertAt > 0 And sHTML <> "" Then
+                    If insertAt > 0 And stampTemplate <> "" Then
                         originalSubject = Left(safeItem.Subject, insertAt - 1)
                     Else
                         originalSubject = safeItem.Subject
                     End If
-                    Dim insertAt3 As Integer
+                    Dim insertBeforeSubject As Integer
                     ' Not written by EnsureDefaultSettings, so by default the stamp is appended
                     ' after the subject.
-                    insertAt3 = CInt(GetSetting(CYSUtil.YSUtil_GetAppTitle, m_section, "InsertTimeBeforeSubject", "0"))
+                    insertBeforeSubject = CInt(GetSetting(CYSUtil.YSUtil_GetAppTitle, m_section, "InsertTimeBeforeSubject", "0"))
 
-                    If insertAt3 <> 0 Then
+                    If insertBeforeSubject <> 0 Then
                         safeItem.Subject = timeStamp & originalSubject
                     Else
                         safeItem.Subject = originalSubject & timeStamp
