@@ -53,31 +53,24 @@ SetDirty_ERR:
 
     ''' <summary>
     ''' Marks the page dirty only when the text differs from the stored value, or from the default
-    ''' that LoadValues shows when none is stored. Cancel is passed back unchanged, so focus can
-    ''' always leave.
+    ''' that LoadValues shows when none is stored. Cancel is never set, so focus can always leave.
     ''' </summary>
     Private Sub cboDateFormat_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles cboDateFormat.Validating
-        Dim Cancel As Boolean = eventArgs.Cancel
         Dim sOldValue As String
 
         sOldValue = GetSetting(YSUtil_GetAppTitle, m_section, "DateFormat", "MM/dd/yyyy")
-        If CStr(sOldValue) <> cboDateFormat.Text Then
+        If sOldValue <> cboDateFormat.Text Then
             SetDirty()
         End If
-
-        eventArgs.Cancel = Cancel
     End Sub
 
     Private Sub cboTimeFormat_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles cboTimeFormat.Validating
-        Dim Cancel As Boolean = eventArgs.Cancel
         Dim sOldValue As String
 
         sOldValue = GetSetting(YSUtil_GetAppTitle, m_section, "TimeFormat", "h:mm tt")
-        If CStr(sOldValue) <> cboTimeFormat.Text Then
+        If sOldValue <> cboTimeFormat.Text Then
             SetDirty()
         End If
-
-        eventArgs.Cancel = Cancel
     End Sub
 
     ''' <summary>
@@ -145,8 +138,7 @@ SetDirty_ERR:
 
     Public ReadOnly Property Dirty() As Boolean Implements ElnetoInterfaceEngine.IModulePropAPI.Dirty
         Get
-            Dim Value As Boolean = m_isDirty
-            Dirty = Value
+            Dirty = m_isDirty
         End Get
     End Property
 
@@ -269,7 +261,6 @@ LoadValues_ERR:
     Private Sub HandleMouseMove(ByRef theControlName As String)
 
         Dim HotHelp As String
-        Dim curHotHelp As String
 
         HotHelp = ""
         If Not (m_host Is Nothing) Then
@@ -280,8 +271,7 @@ LoadValues_ERR:
                 If Not (m_lastHotHelp = theControlName) Then
                     m_lastHotHelp = theControlName
 
-                    curHotHelp = YSUtil_GetHelpForControl(m_helpTexts, theControlName)
-                    HotHelp = curHotHelp
+                    HotHelp = YSUtil_GetHelpForControl(m_helpTexts, theControlName)
                     m_host.SetHotHelp(HotHelp, m_errorState)
                 End If
             End If
