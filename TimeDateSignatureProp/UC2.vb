@@ -1,7 +1,6 @@
 Option Strict Off
 Option Explicit On
 Imports VB = Microsoft.VisualBasic
-Imports VB6 = Microsoft.VisualBasic.Compatibility.VB6
 Imports ElnetoShared.CYSUtil
 Partial Public Class UC2
 	Implements ElnetoInterfaceEngine.IModulePropAPI
@@ -50,11 +49,10 @@ Partial Public Class UC2
 		Return
 
 SetDirtyError: 
-		YSUtil_MsgBox(("Error occurred." & "  Reason: " & Err.Description), 0, "TimeDateSignature.SetDirty")
+		YSUtil_MsgBox("Error occurred.  Reason: " & Err.Description, vbOKOnly, "TimeDateSignature.SetDirty")
 	End Sub
 
 	Private Sub cboDateFormat_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles cboDateFormat.Validating
-		Dim Cancel As Boolean = eventArgs.Cancel
 		Dim sVal As String
 
 		' The saved value is compared with the edited text. With nothing saved the default is
@@ -63,19 +61,16 @@ SetDirtyError:
 		If sVal <> Me.cboDateFormat.Text Then
 			SetDirty()
 		End If
-		' Cancel is passed back unchanged, so this check never keeps focus in the combo box.
-		eventArgs.Cancel = Cancel
+		' Cancel is never set, so this check never keeps focus in the combo box.
 	End Sub
 
 	Private Sub cboTimeFormat_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles cboTimeFormat.Validating
-		Dim Cancel As Boolean = eventArgs.Cancel
 		Dim sVal As String
 
 		sVal = GetSetting(YSUtil_GetAppTitle(), m_section, "TimeFormat", "h:nn AMPM")
 		If sVal <> Me.cboTimeFormat.Text Then
 			SetDirty()
 		End If
-		eventArgs.Cancel = Cancel
 	End Sub
 
 	Private Sub chkInsertIntoSubject_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkInsertIntoSubject.CheckStateChanged
@@ -144,7 +139,6 @@ SetDirtyError:
 
 	WriteOnly Property Enabled() As Boolean Implements ElnetoInterfaceEngine.IModulePropAPI.Enabled
 		Set(ByVal Value As Boolean)
-			'UPGRADE_NOTE: Controls was upgraded to System.Windows.Forms.Control.Controls. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="B09A0ACA-FC78-48B3-AD87-A9481F3CE3CA"'
 			Dim ctl As Object
 			' Only the direct children, the three group boxes, are set. Their child controls
 			' follow the state of their container.
@@ -178,7 +172,7 @@ SetDirtyError:
 	Sub LoadValues() Implements ElnetoInterfaceEngine.IModulePropAPI.LoadValues
 		On Error GoTo LoadValuesError
 
-		Dim LineNum As Object
+		Dim LineNum As Integer
 
 		LineNum = 2
 		cboDateFormat.Items.Add("m/d/yy")
@@ -209,12 +203,12 @@ SetDirtyError:
 		txtDateTimeStampText.Text = GetSetting(YSUtil_GetAppTitle(), m_section, "DateTimeStampText", "This email was sent on <date> at <time>.")
 
 		LineNum = 8
-		chkInsertIntoSubject.CheckState = CShort(GetSetting(YSUtil_GetAppTitle(), m_section, "InsertIntoSubject", CStr(0)))
+		chkInsertIntoSubject.CheckState = CShort(GetSetting(YSUtil_GetAppTitle(), m_section, "InsertIntoSubject", CStr(CheckState.Unchecked)))
 
 		Exit Sub
 
 LoadValuesError: 
-		YSUtil_MsgBox(("Error occurred at line " & CStr(LineNum) & ".  Reason: " & Err.Description), 0, "TimeDateSignature.LoadValues")
+		YSUtil_MsgBox("Error occurred at line " & CStr(LineNum) & ".  Reason: " & Err.Description, vbOKOnly, "TimeDateSignature.LoadValues")
 	End Sub
 
 	Function SendPropMessage(ByRef theMessage As String, ByRef theData As String) As String Implements ElnetoInterfaceEngine.IModulePropAPI.SendPropMessage
@@ -274,16 +268,16 @@ LoadValuesError:
 		m_helpTexts = New VB.Collection
 		' Each control's Name is the collection key. VB.Collection raises an error on a duplicate
 		' key, so each control can be added only once.
-		m_helpTexts.Add(YSUtil_GetHelpForControl(m_langStrings, (1)), frameTimeDateSignatureText.Name)
-		m_helpTexts.Add(YSUtil_GetHelpForControl(m_langStrings, (3)), lblTimeDateSignatureText.Name)
-		m_helpTexts.Add(YSUtil_GetHelpForControl(m_langStrings, (5)), txtDateTimeStampText.Name)
-		m_helpTexts.Add(YSUtil_GetHelpForControl(m_langStrings, (7)), FrameDateTimeFormat.Name)
-		m_helpTexts.Add(YSUtil_GetHelpForControl(m_langStrings, (9)), lblDateFormat.Name)
-		m_helpTexts.Add(YSUtil_GetHelpForControl(m_langStrings, (11)), cboDateFormat.Name)
-		m_helpTexts.Add(YSUtil_GetHelpForControl(m_langStrings, (13)), lblTimeFormat.Name)
-		m_helpTexts.Add(YSUtil_GetHelpForControl(m_langStrings, (15)), cboTimeFormat.Name)
-		m_helpTexts.Add(YSUtil_GetHelpForControl(m_langStrings, (17)), FrameOptions.Name)
-		m_helpTexts.Add(YSUtil_GetHelpForControl(m_langStrings, (19)), chkInsertIntoSubject.Name)
+		m_helpTexts.Add(YSUtil_GetHelpForControl(m_langStrings, 1), frameTimeDateSignatureText.Name)
+		m_helpTexts.Add(YSUtil_GetHelpForControl(m_langStrings, 3), lblTimeDateSignatureText.Name)
+		m_helpTexts.Add(YSUtil_GetHelpForControl(m_langStrings, 5), txtDateTimeStampText.Name)
+		m_helpTexts.Add(YSUtil_GetHelpForControl(m_langStrings, 7), FrameDateTimeFormat.Name)
+		m_helpTexts.Add(YSUtil_GetHelpForControl(m_langStrings, 9), lblDateFormat.Name)
+		m_helpTexts.Add(YSUtil_GetHelpForControl(m_langStrings, 11), cboDateFormat.Name)
+		m_helpTexts.Add(YSUtil_GetHelpForControl(m_langStrings, 13), lblTimeFormat.Name)
+		m_helpTexts.Add(YSUtil_GetHelpForControl(m_langStrings, 15), cboTimeFormat.Name)
+		m_helpTexts.Add(YSUtil_GetHelpForControl(m_langStrings, 17), FrameOptions.Name)
+		m_helpTexts.Add(YSUtil_GetHelpForControl(m_langStrings, 19), chkInsertIntoSubject.Name)
 
 	End Sub
 
@@ -296,18 +290,10 @@ LoadValuesError:
 	End Sub
 
 	Private Sub lblTimeDateSignatureText_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles lblTimeDateSignatureText.MouseMove
-		Dim Button As Short = eventArgs.Button \ &H100000
-		Dim Shift As Short = System.Windows.Forms.Control.ModifierKeys \ &H10000
-		Dim X As Single = VB6.PixelsToTwipsX(eventArgs.X)
-		Dim Y As Single = VB6.PixelsToTwipsY(eventArgs.Y)
 		HandleMouseMove(lblTimeDateSignatureText.Name)
 	End Sub
 
 	Private Sub txtDateTimeStampText_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles txtDateTimeStampText.MouseMove
-		Dim Button As Short = eventArgs.Button \ &H100000
-		Dim Shift As Short = System.Windows.Forms.Control.ModifierKeys \ &H10000
-		Dim X As Single = VB6.PixelsToTwipsX(eventArgs.X)
-		Dim Y As Single = VB6.PixelsToTwipsY(eventArgs.Y)
 		HandleMouseMove(txtDateTimeStampText.Name)
 	End Sub
 
@@ -316,10 +302,6 @@ LoadValuesError:
 	End Sub
 
 	Private Sub lblDateFormat_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles lblDateFormat.MouseMove
-		Dim Button As Short = eventArgs.Button \ &H100000
-		Dim Shift As Short = System.Windows.Forms.Control.ModifierKeys \ &H10000
-		Dim X As Single = VB6.PixelsToTwipsX(eventArgs.X)
-		Dim Y As Single = VB6.PixelsToTwipsY(eventArgs.Y)
 		HandleMouseMove(lblDateFormat.Name)
 	End Sub
 
@@ -328,10 +310,6 @@ LoadValuesError:
 	End Sub
 
 	Private Sub lblTimeFormat_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles lblTimeFormat.MouseMove
-		Dim Button As Short = eventArgs.Button \ &H100000
-		Dim Shift As Short = System.Windows.Forms.Control.ModifierKeys \ &H10000
-		Dim X As Single = VB6.PixelsToTwipsX(eventArgs.X)
-		Dim Y As Single = VB6.PixelsToTwipsY(eventArgs.Y)
 		HandleMouseMove(lblTimeFormat.Name)
 	End Sub
 
@@ -344,10 +322,6 @@ LoadValuesError:
 	End Sub
 
 	Private Sub chkInsertIntoSubject_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles chkInsertIntoSubject.MouseMove
-		Dim Button As Short = eventArgs.Button \ &H100000
-		Dim Shift As Short = System.Windows.Forms.Control.ModifierKeys \ &H10000
-		Dim X As Single = VB6.PixelsToTwipsX(eventArgs.X)
-		Dim Y As Single = VB6.PixelsToTwipsY(eventArgs.Y)
 		HandleMouseMove(chkInsertIntoSubject.Name)
 	End Sub
 
